@@ -74,6 +74,37 @@ Partial Public Class resultsFrm
         UseNewBackground()
     End Sub
 
+    Private Sub AutoBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoBtn.Click
+        Form1.tempbackground = Form1.AutomaticBackground()
+        CreateBackgroundChart()
+    End Sub
+
+    Private Sub BackgroundChart_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BackgroundChart.Click
+        ' The level is read off the y axis at the height clicked, kept within the axis' 0 to 1.
+        Form1.tempbackground = Math.Max(0, Math.Min(1, BackgroundChart.ChartAreas(0).AxisY.PixelPositionToValue(e.Y)))
+        CreateBackgroundChart()
+    End Sub
+
+    Private Sub UpBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpBtn.Click
+        Form1.tempbackground = Math.Min(1, Form1.tempbackground + 0.01)
+        CreateBackgroundChart()
+    End Sub
+
+    Private Sub DownBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownBtn.Click
+        Form1.tempbackground = Math.Max(0, Form1.tempbackground - 0.01)
+        CreateBackgroundChart()
+    End Sub
+
+    Private Sub TextBackground_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBackground.Leave
+        ' Text that is not a number leaves the level as it was; the redraw shows that level again.
+        If IsNumeric(TextBackground.Text) Then Form1.tempbackground = CDbl(TextBackground.Text)
+        CreateBackgroundChart()
+    End Sub
+
+    Private Sub TextBackground_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBackground.KeyDown
+        If e.KeyCode = Keys.Enter Then TextBackground_Leave(sender, e)
+    End Sub
+
     Private Sub resultsFrm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim DialogResult As System.Windows.Forms.DialogResult
         Dim SaveAllFileName As Object
@@ -501,6 +532,31 @@ Partial Public Class resultsFrm
             If cbindex >= 0 Then mod3Box.SelectedIndex = cbindex
         End If
 
+        CreateAnnotatedImage()
+    End Sub
+
+    Private Sub ResetBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetBtn.Click
+        mod1Box.SelectedIndex = 0
+        mod2Box.SelectedIndex = 0
+        mod3Box.SelectedIndex = 0
+        CreateAnnotatedImage()
+    End Sub
+
+    Private Sub ModBox_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mod1Box.SelectionChangeCommitted, mod2Box.SelectionChangeCommitted, mod3Box.SelectionChangeCommitted
+        CreateAnnotatedImage()
+    End Sub
+
+    ''' <summary>
+    ''' Each check box stores its own state, so that loading one of them in resultsFrm_Load never
+    ''' overwrites the stored state of the other.
+    ''' </summary>
+    Private Sub GridChckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GridChckBox.CheckedChanged
+        SaveSetting("Array Analysis", "Settings", "ShowAssignedSpots", CStr(GridChckBox.Checked))
+        CreateAnnotatedImage()
+    End Sub
+
+    Private Sub BothChckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BothChckBox.CheckedChanged
+        SaveSetting("Array Analysis", "Settings", "MapBothSides", CStr(BothChckBox.Checked))
         CreateAnnotatedImage()
     End Sub
 

@@ -51,6 +51,12 @@ Partial Public Class resultsFrm
         Cursor.Current = Cursors.Default
 
     End Sub
+    Private Sub AdjustForBackgroundIntensity()
+        ' Intensity above the background in use, never below 0.
+        For n As Integer = 1 To Form1.peptot
+            Form1.intenback(n) = Math.Max(0, Form1.inten(n) - Form1.background)
+        Next
+    End Sub
     Private Sub resultsFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.AppIcon
         Dim cursorObj As New MemoryStream(My.Resources.cursor1)
@@ -216,6 +222,60 @@ Partial Public Class resultsFrm
         ReactivityChart.Series(0).Points(Form1.modextot - 1).Color = Color.Green
 
         ReactivityChart.Update()
+    End Sub
+    Private Sub CreateAlignmentPicture()
+        AlignmentPictureBox.Image = SlideScan.spottedmaster_pic
+    End Sub
+    Private Sub CreateBackgroundChart()
+        Dim PeptideNumbers(0 To Form1.peptot - 1) As Double
+        Dim Intensities(0 To Form1.peptot - 1) As Double
+        For i As Integer = 0 To Form1.peptot - 1
+            PeptideNumbers(i) = i + 1
+            Intensities(i) = Form1.inten(i + 1)
+        Next
+        BackgroundChart.Titles.Item(1).Text = SlideScan.ChartSubtitlesBox.Text
+        BackgroundChart.Titles.Item(2).Text = SlideScan.ExperimentNotesBox.Text
+
+        BackgroundChart.Series("Data").Points.DataBindXY(PeptideNumbers, Intensities)
+        ' The level being edited, as a line across all peptides.
+        BackgroundChart.Series("Background").Points.DataBindXY({1.0, Form1.peptot}, {Form1.tempbackground, Form1.tempbackground})
+        TextBackground.Text = Format(Math.Round(Form1.tempbackground, 3), "")
+        BackgroundChart.Update()
+    End Sub
+    ''' <summary>
+    ''' 255 where peptide n carries the kind chosen in the box, else 0. The box's first item chooses
+    ''' no kind.
+    ''' </summary>
+    Private Function ColourPart(ByVal Box As ComboBox, ByVal n As Integer) As Integer
+        If Box.SelectedIndex > 0 AndAlso Form1.modif(n, Box.SelectedIndex) <> 0 Then Return 255
+        Return 0
+    End Function
+    Private Sub CreateAnnotatedImage()
+        Dim AnnotatedPic As New Bitmap(arrayPict.Width, arrayPict.Height)
+        Dim g As Graphics = Graphics.FromImage(AnnotatedPic)
+        g.Clear(Color.White)
+        g.DrawImage(SlideScan.adjustedmaster_pic, 0, AnnotationPictureOffsetY)
+
+        Dim radius As Single = SlideScan.radius
+        For n As Integer = 1 To Form1.peptot
+            Dim LeftSpot As New RectangleF(SlideScan.SpotXL(n) - radius, SlideScan.SpotYL(n) - radius + AnnotationPictureOffsetY, radius * 2, radius * 2)
+            Dim RightSpot As New RectangleF(SlideScan.SpotXR(n) - radius, SlideScan.SpotYR(n) - radius + AnnotationPictureOffsetY, radius * 2, radius * 2)
+            ' mod1Box gives red, mod2Box green and mod3Box blue, added together where a peptide carries
+            ' several of the chosen kinds.
+            Dim SpotColor As Color = Color.FromArgb(ColourPart(mod1Box, n), ColourPart(mod2Box, n), ColourPart(mod3Box, n))
+            If SpotColor.ToArgb <> Color.Black.ToArgb Then
+                Using SpotBrush As New SolidBrush(SpotColor)
+                    g.FillEllipse(SpotBrush, LeftSpot)
+                    If BothChckBox.Checked Then g.FillEllipse(SpotBrush, RightSpot)
+                End Using
+            End If
+            If GridChckBox.Checked Then
+                g.DrawEllipse(Pens.Gray, LeftSpot)
+                g.DrawEllipse(Pens.Gray, RightSpot)
+            End If
+        Next
+        g.Dispose()
+        arrayPict.Image = AnnotatedPic
     End Sub
     Private Sub CreateScatterChart()
         Dim ErrorChartCounts(0 To 6) As Integer
