@@ -31,6 +31,6 @@ Partial Class AboutBox1
     End Sub
 
     Private Sub LinkLabelOrderArray_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelOrderArray.LinkClicked
-        System.Diagnostics.Process.Start("http://www.quaviza.com/catalog/667/histone-peptide-array")
+        OpenAddress("http://www.quaviza.com/catalog/667/histone-peptide-array")
     End Sub
 End Class

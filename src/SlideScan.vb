@@ -926,7 +926,7 @@ Public Class SlideScan
     End Sub
 
     Public Sub OpenOrderingPage()
-        System.Diagnostics.Process.Start("http://www.peptide-arrays.example/catalog/667/histone-peptide-array")
+        OpenAddress("http://www.peptide-arrays.example/catalog/667/histone-peptide-array")
     End Sub
 
     Private Sub DarkRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DarkRadioButton.CheckedChanged
