@@ -98,8 +98,8 @@ Module Form1
     Public Sub CreateRankOutput()
         Dim SingleIntensity(modextot) As Double
         For k As Integer = 1 To modextot
-            Dim WithSum, WithoutSum As Double
-            Dim WithCount, WithoutCount As Integer
+            Dim WithSum As Double = 0, WithoutSum As Double = 0
+            Dim WithCount As Integer = 0, WithoutCount As Integer = 0
             For n As Integer = 1 To peptot
                 If modif(n, k) <> 0 Then
                     WithSum += intenback(n)
