@@ -39,7 +39,7 @@ Module Driver
                                  End Sub) With {.IsBackground = True}
         Worker.SetApartmentState(ApartmentState.STA)
         Worker.Start()
-        Assert.True(Worker.Join(120000), "the test did not finish: a dialog was left open")
+        Assert.True(Worker.Join(120000), "the test did not finish: a dialog was left open. " & If(Failure Is Nothing, "", Failure.ToString()))
         If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
     End Sub
 
@@ -57,17 +57,24 @@ Module Driver
     End Function
 
     ''' <summary>
-    ''' Answers the next modal dialog that opens on this thread: Reply gets its form while it is
-    ''' shown.
+    ''' Answers the next modal dialog that opens on this thread (with that caption, where one is
+    ''' given): Reply gets its form a second after it shows, and again while it stays open. Mono's
+    ''' file dialogs list their folder in the background, and a click before that is done hangs them.
     ''' </summary>
-    Public Sub Answer(ByVal Reply As Action(Of Form))
+    Public Sub Answer(ByVal Reply As Action(Of Form), Optional ByVal Caption As String = Nothing)
         Dim Known As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-        Dim Poll As New Windows.Forms.Timer With {.Interval = 50}
+        Dim Dialog As Form = Nothing
+        Dim Shown As DateTime
+        Dim Poll As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler Poll.Tick, Sub()
-                                  Dim Dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso Not Known.Contains(f))
-                                  If Dialog Is Nothing Then Exit Sub
-                                  Poll.Dispose()
-                                  Reply(Dialog)
+                                  If Dialog Is Nothing Then
+                                      Dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso Not Known.Contains(f) AndAlso (Caption Is Nothing OrElse f.Text = Caption))
+                                      Shown = DateTime.Now
+                                  ElseIf Dialog.IsDisposed OrElse Not Dialog.Visible Then
+                                      Poll.Dispose()
+                                  ElseIf DateTime.Now - Shown > TimeSpan.FromSeconds(1) Then
+                                      Reply(Dialog)
+                                  End If
                               End Sub
         Poll.Start()
     End Sub
