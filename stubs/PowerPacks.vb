@@ -51,6 +51,22 @@ Namespace Global.Microsoft.VisualBasic.PowerPacks
             Next
         End Sub
 
+        ''' <summary>
+        ''' Mono stacks the child windows in reverse when it makes the form's window anew (as for a
+        ''' change of ShowInTaskbar), which leaves this form-sized container over every other control.
+        ''' Once that is over, bringing the parent's controls to the front in reverse order restores
+        ''' the designer's stacking, with the container beneath them as the real one stays.
+        ''' </summary>
+        Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            BeginInvoke(New MethodInvoker(Sub()
+                                              If Parent Is Nothing Then Return
+                                              For Each Sibling As Control In Parent.Controls.Cast(Of Control)().Reverse().ToList()
+                                                  Sibling.BringToFront()
+                                              Next
+                                          End Sub))
+        End Sub
+
         Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
             MyBase.OnMouseClick(e)
             For Each TheShape As Shape In Shapes
