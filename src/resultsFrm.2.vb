@@ -139,26 +139,27 @@ Partial Public Class resultsFrm
         If TempFileName Is Nothing Then
             Return Nothing
         Else
-            Dim OverwriteMgs As New OverwriteFilesForm
-            Dim NumFilesToWrite As Integer = 0
-            ' Only entries with a FileSuffix produce a file. Any existing file among them is
-            ' listed so the user can approve overwriting it.
-            For Each TabInfoItem As TabInfoStructure In TabsInfo
-                If Not TabInfoItem.FileSuffix Is Nothing Then
-                    Dim NextFileName As String = TempFileName & TabInfoItem.FileSuffix
-                    If My.Computer.FileSystem.FileExists(NextFileName) Then
-                        NumFilesToWrite += 1
-                        OverwriteMgs.FileListBox.Text &= NextFileName & vbCrLf
+            Using OverwriteMgs As New OverwriteFilesForm
+                Dim NumFilesToWrite As Integer = 0
+                ' Only entries with a FileSuffix produce a file. Any existing file among them is
+                ' listed so the user can approve overwriting it.
+                For Each TabInfoItem As TabInfoStructure In TabsInfo
+                    If Not TabInfoItem.FileSuffix Is Nothing Then
+                        Dim NextFileName As String = TempFileName & TabInfoItem.FileSuffix
+                        If My.Computer.FileSystem.FileExists(NextFileName) Then
+                            NumFilesToWrite += 1
+                            OverwriteMgs.FileListBox.Text &= NextFileName & vbCrLf
+                        End If
+                    End If
+                Next
+                If NumFilesToWrite > 0 Then
+                    ' Any answer other than OK aborts the whole Save All, and the caller treats
+                    ' Nothing as cancelled.
+                    If OverwriteMgs.ShowDialog <> Windows.Forms.DialogResult.OK Then
+                        Return Nothing
                     End If
                 End If
-            Next
-            If NumFilesToWrite > 0 Then
-                ' Any answer other than OK aborts the whole Save All, and the caller treats
-                ' Nothing as cancelled.
-                If OverwriteMgs.ShowDialog <> Windows.Forms.DialogResult.OK Then
-                    Return Nothing
-                End If
-            End If
+            End Using
             Return TempFileName
         End If
     End Function
@@ -276,7 +277,7 @@ Partial Public Class resultsFrm
 
     ''' <summary>
     ''' Charts are always written as PNG, whatever extension the name has. A failed write shows a
-    ''' message instead of stopping the caller.
+    ''' message instead of stopping the caller, and is neither logged nor counted as saved.
     ''' </summary>
     Private Sub WriteChartFile(ByRef TheChart As Chart, ByVal FileName As String)
         Cursor.Current = Cursors.WaitCursor
@@ -284,6 +285,7 @@ Partial Public Class resultsFrm
             TheChart.SaveImage(FileName, System.Drawing.Imaging.ImageFormat.Png)
         Catch ex As Exception
             ShowFileWriteError(FileName)
+            Exit Sub
         End Try
         Protocol.Text &= "Picture saved: " & FileName & vbCrLf
         IsModified = False
@@ -298,6 +300,7 @@ Partial Public Class resultsFrm
             TheImage.Save(FileName, System.Drawing.Imaging.ImageFormat.Png)
         Catch ex As Exception
             ShowFileWriteError(FileName)
+            Exit Sub
         End Try
         Protocol.Text &= "Picture saved: " & FileName & vbCrLf
         IsModified = False
@@ -313,6 +316,7 @@ Partial Public Class resultsFrm
             My.Computer.FileSystem.WriteAllText(FileName, TheText, False)
         Catch ex As Exception
             ShowFileWriteError(FileName)
+            Exit Sub
         End Try
         Protocol.Text = Protocol.Text & "Output saved: " & FileName & vbCrLf
         IsModified = False

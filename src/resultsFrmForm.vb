@@ -180,11 +180,11 @@ Partial Public Class resultsFrm
         Dim yvalues(0 To (Form1.modextot - 1)) As Double
         Dim xlabels(0 To (Form1.modextot - 1)) As String
 
-        ' modadj stays 1 when the selected modification has no positive single-peptide index, so
-        ' bars are unscaled. Example: a reference intensity of 0.4 gives Scaling 2.5, so 0.3 plots
-        ' as 0.75 and 0.6 is capped at 1.0.
+        ' modadj stays 1 when the selected modification has no positive single-peptide index, or
+        ' that peptide is not above background, so bars are unscaled. Example: a reference
+        ' intensity of 0.4 gives Scaling 2.5, so 0.3 plots as 0.75 and 0.6 is capped at 1.0.
         Dim modadj As Double = 1.0
-        If Form1.Singles(modnum) > 0 Then
+        If Form1.Singles(modnum) > 0 AndAlso Form1.intenback(Form1.Singles(modnum)) > 0 Then
             modadj = Form1.intenback(Form1.Singles(modnum))
         End If
         Dim Scaling As Double = 1.0 / modadj

@@ -234,6 +234,16 @@ Public Class ResultsTests
         OnUiThread(Sub()
                        Dim Folder As String = NewFolder()
                        Dim Results As resultsFrm = Analyse(Folder)
+                       ' No file can be made in /proc: the picture, the chart and the table each warn,
+                       ' are not logged as saved, and leave the analysis unsaved.
+                       For Each Tab As Integer In {0, 1, 7}
+                           Results.TabControl.SelectedIndex = Tab
+                           Answer(ChooseFile("/proc/unwritable"))
+                           Answer(Press("OK"), Title)
+                           Results.SaveItem0AsToolStripMenuItem.PerformClick()
+                           Assert.DoesNotContain("/proc/unwritable", Results.Protocol.Text)
+                           Assert.True(Field(Of Boolean)(Results, "IsModified"))
+                       Next
                        Results.TabControl.SelectedIndex = 1
                        Assert.Equal("Save Spot Intensity Error As...", Results.SaveItem1AsToolStripMenuItem.Text)
                        Assert.False(Results.SaveItem2AsToolStripMenuItem.Visible)
