@@ -77,7 +77,10 @@ Public Class SlideScan
             imagenm = Form1.Getpath(imagename) & Form1.GetFileName(imagename)
             imagetitle = Path.GetFileName(imagenm)
 
+            Dim PreviousPic As Bitmap = master_pic
             master_pic = Image.FromFile(OpenFileDialog1.FileName)
+            ' Frees the previous slide and its file.
+            If Not PreviousPic Is Nothing Then PreviousPic.Dispose()
             ChartSubtitlesBox.Text = imagetitle
             imagetimestamp = FileSystem.FileDateTime(OpenFileDialog1.FileName)
             ExperimentNotesBox.Text = Format(imagetimestamp, "Medium Date") & " " & Format(imagetimestamp, "Medium Time")
@@ -101,6 +104,8 @@ Public Class SlideScan
         CropY1 = 0
         CropX2 = master_pic.Width - 1
         CropY2 = master_pic.Height - 1
+        ' An image at most 1000 x 340 is stretched over the whole display, so the crop is the image.
+        If master_pic.Width <= PicW AndAlso master_pic.Height <= PicH Then Exit Sub
 
         ' Keeps the 340 / 1000 = 0.34 ratio by extending one side only. For a 3000 x 500 image the
         ' ratio is 0.167, so CropY2 = CInt(2999 * 0.34) = 1020.
@@ -859,7 +864,11 @@ Public Class SlideScan
             g.DrawEllipse(bluecircle, Bxx - 8, Byy - 8, 16, 16)
         End If
 
+        g.Dispose()
+        ' The image shown until now is drawn anew from spottedmaster_pic each time, so it is freed.
+        Dim ShownImage As Image = SlidePic.Image
         SlidePic.Image = buffer
+        If Not ShownImage Is Nothing Then ShownImage.Dispose()
 
     End Sub
 

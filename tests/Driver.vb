@@ -110,9 +110,10 @@ Module Driver
 
     ''' <summary>
     ''' Writes a made-up 1000 x 340 slide: both halves hold the 16 x 24 spots, 18 px apart, spot A1
-    ''' at (40, 40) on the left and (490, 40) on the right. Light spots on black where Inverted.
+    ''' at (40, 40) on the left and (490, 40) on the right. Light spots on black where Inverted;
+    ''' squashed to a smaller Height where one is given.
     ''' </summary>
-    Public Function MakeSlide(ByVal Folder As String, Optional ByVal Inverted As Boolean = False) As String
+    Public Function MakeSlide(ByVal Folder As String, Optional ByVal Inverted As Boolean = False, Optional ByVal Height As Integer = 340) As String
         Dim FileName As String = Path.Combine(Folder, "slide.png")
         Using Slide As New Bitmap(1000, 340), g As Graphics = Graphics.FromImage(Slide)
             g.Clear(If(Inverted, Color.Black, Color.White))
@@ -124,7 +125,9 @@ Module Driver
                     Next
                 End Using
             Next
-            Slide.Save(FileName, Imaging.ImageFormat.Png)
+            Using Squashed As New Bitmap(Slide, 1000, Height)
+                Squashed.Save(FileName, Imaging.ImageFormat.Png)
+            End Using
         End Using
         Return FileName
     End Function

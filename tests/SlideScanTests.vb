@@ -67,18 +67,22 @@ Public Class SlideScanTests
     <Fact>
     Public Sub CropFillsTheDisplayWithTheDraggedRegion()
         OnUiThread(Sub()
-                       Dim Slides As SlideScan = OpenSlide(MakeSlide(NewFolder()))
-                       Assert.False(Slides.CropButton.Enabled)
-                       ' A 100 x 34 box already has the display's 0.34 ratio, so it is shown ten times larger.
-                       Raise(Slides.SlidePic, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 31, 31, 0))
-                       Raise(Slides.SlidePic, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 131, 65, 0))
-                       Raise(Slides.SlidePic, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 131, 65, 0))
-                       Slides.CropButton.PerformClick()
-                       ' Spot A1, centred at (40, 40) with radius 6, now covers (90, 90) with radius 60.
-                       Assert.True(Slides.adjustedmaster_pic.GetPixel(90, 90).GetBrightness() < 0.9)
-                       Assert.True(Slides.adjustedmaster_pic.GetPixel(90, 145).GetBrightness() < 0.9)
-                       Assert.Equal(1.0, Slides.adjustedmaster_pic.GetPixel(5, 5).GetBrightness(), 3)
-                       Assert.False(Slides.CropButton.Enabled)
+                       ' A slide squashed to 1000 x 200 is stretched back to 1000 x 340 on the display,
+                       ' and the crop follows what is shown.
+                       For Each Height As Integer In {340, 200}
+                           Dim Slides As SlideScan = OpenSlide(MakeSlide(NewFolder(), Height:=Height))
+                           Assert.False(Slides.CropButton.Enabled)
+                           ' A 100 x 34 box already has the display's 0.34 ratio, so it is shown ten times larger.
+                           Raise(Slides.SlidePic, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 31, 31, 0))
+                           Raise(Slides.SlidePic, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 131, 65, 0))
+                           Raise(Slides.SlidePic, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 131, 65, 0))
+                           Slides.CropButton.PerformClick()
+                           ' Spot A1, centred at (40, 40) with radius 6, now covers (90, 90) with radius 60.
+                           Assert.True(Slides.adjustedmaster_pic.GetPixel(90, 90).GetBrightness() < 0.9)
+                           Assert.True(Slides.adjustedmaster_pic.GetPixel(90, 145).GetBrightness() < 0.9)
+                           Assert.Equal(1.0, Slides.adjustedmaster_pic.GetPixel(5, 5).GetBrightness(), 3)
+                           Assert.False(Slides.CropButton.Enabled)
+                       Next
                    End Sub)
     End Sub
 
