@@ -67,14 +67,14 @@ Public Class SlideScan
     Public F_DataLoaded As Boolean
 
     Private Sub OpenSlideBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenSlideBtn.Click
-        Form1.Start()
+        PeptideArray.Start()
     End Sub
 
     Sub open_scan()
         OpenFileDialog1.Title = "Load Scanned Image file"
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             imagename = OpenFileDialog1.FileName
-            imagenm = Form1.Getpath(imagename) & Form1.GetFileName(imagename)
+            imagenm = PeptideArray.Getpath(imagename) & PeptideArray.GetFileName(imagename)
             imagetitle = Path.GetFileName(imagenm)
 
             Dim PreviousPic As Bitmap = master_pic
@@ -593,11 +593,11 @@ Public Class SlideScan
                 SpotIntL(resfilerasterX) = (SpotIntL(resfilerasterX) - r_max) / (L_max - r_max)
             End If
             SpotIntAvrg(resfilerasterX) = (SpotIntL(resfilerasterX) + SpotIntR(resfilerasterX)) / 2
-            Form1.inten(resfilerasterX) = SpotIntAvrg(resfilerasterX)
+            PeptideArray.inten(resfilerasterX) = SpotIntAvrg(resfilerasterX)
         Next
 
 
-        Form1.norm()
+        PeptideArray.norm()
         For resfilerasterX = 1 To (16 * 24)
             ' Error is half the left/right difference. With L 0.8 and R 0.4, the average is 0.6
             ' and the error 0.2.
@@ -614,7 +614,7 @@ Public Class SlideScan
         ' from Str$, which always uses a period and adds a leading space to non-negative values.
         TempString += "Peptide No." & listsep & "Location" & listsep & "Name" & listsep & "Mod 1" & listsep & "Mod 2" & listsep & "Mod 3" & listsep & "Mod 4" & listsep & "Intensity left" & listsep & "Intensity right" & listsep & "Intensity av." & listsep & "Error" & vbCrLf
         For resfilerasterX = 1 To (16 * 24)
-            TempString += Format(resfilerasterX, "") & listsep & Form1.namestuff(resfilerasterX, 1) & listsep & Form1.namestuff(resfilerasterX, 2) & listsep & Form1.namestuff(resfilerasterX, 3) & listsep & Form1.namestuff(resfilerasterX, 4) & listsep & Form1.namestuff(resfilerasterX, 5) & listsep & Form1.namestuff(resfilerasterX, 6) & listsep
+            TempString += Format(resfilerasterX, "") & listsep & PeptideArray.namestuff(resfilerasterX, 1) & listsep & PeptideArray.namestuff(resfilerasterX, 2) & listsep & PeptideArray.namestuff(resfilerasterX, 3) & listsep & PeptideArray.namestuff(resfilerasterX, 4) & listsep & PeptideArray.namestuff(resfilerasterX, 5) & listsep & PeptideArray.namestuff(resfilerasterX, 6) & listsep
             TempString += Str$(SpotIntL(resfilerasterX)) & listsep & Str$(SpotIntR(resfilerasterX)) & listsep & Str$(SpotIntAvrg(resfilerasterX)) & listsep & Str$(spotinterror(resfilerasterX)) & vbCrLf
         Next
 
@@ -724,7 +724,7 @@ Public Class SlideScan
     End Sub
 
     Private Sub StartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartToolStripMenuItem.Click
-        Form1.Start()
+        PeptideArray.Start()
     End Sub
 
     Private Sub SlideScan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

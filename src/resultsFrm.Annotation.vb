@@ -44,16 +44,16 @@ Partial Public Class resultsFrm
             Else
                 Dim RowNames() As String = {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P"}
                 ArrayPlace = RowNames(TestY) & Format(TestX + 1, "") & ": "
-                ArrayPlace &= Form1.namestuff(testSpotNumber, 3)
+                ArrayPlace &= PeptideArray.namestuff(testSpotNumber, 3)
                 ' Fields 4 to 6 are appended only when non-empty; field 3 is always shown.
-                If Form1.namestuff(testSpotNumber, 4).Count > 0 Then
-                    ArrayPlace = ArrayPlace & ", " & Form1.namestuff(testSpotNumber, 4)
+                If PeptideArray.namestuff(testSpotNumber, 4).Count > 0 Then
+                    ArrayPlace = ArrayPlace & ", " & PeptideArray.namestuff(testSpotNumber, 4)
                 End If
-                If Form1.namestuff(testSpotNumber, 5).Count > 0 Then
-                    ArrayPlace = ArrayPlace & ", " & Form1.namestuff(testSpotNumber, 5)
+                If PeptideArray.namestuff(testSpotNumber, 5).Count > 0 Then
+                    ArrayPlace = ArrayPlace & ", " & PeptideArray.namestuff(testSpotNumber, 5)
                 End If
-                If Form1.namestuff(testSpotNumber, 6).Count > 0 Then
-                    ArrayPlace = ArrayPlace & ", " & Form1.namestuff(testSpotNumber, 6)
+                If PeptideArray.namestuff(testSpotNumber, 6).Count > 0 Then
+                    ArrayPlace = ArrayPlace & ", " & PeptideArray.namestuff(testSpotNumber, 6)
                 End If
             End If
         End If

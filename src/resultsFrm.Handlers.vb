@@ -6,8 +6,8 @@ Partial Public Class resultsFrm
     Private Sub CreateSpecificityChart()
         Cursor.Current = Cursors.WaitCursor
         ' The rank arrays are rebuilt here, before the loops below read them.
-        Form1.data_loaded = True
-        Form1.CreateRankOutput()
+        PeptideArray.data_loaded = True
+        PeptideArray.CreateRankOutput()
         Dim fnt As New Font("Arial", 11, FontStyle.Bold)
         Dim fnt1 As New Font("Arial", 10, FontStyle.Regular)
         Dim Y(9) As Double
@@ -19,15 +19,15 @@ Partial Public Class resultsFrm
             SpecificityChart.ChartAreas(0).AxisY.Title = "Specificity Factor"
             ' The rank arrays start at index 1, so the ten bars show ranks 1 to 10 in order.
             For ix = 0 To 9
-                modes(ix) = Form1.modextype(Form1.modrank(ix + 1))
-                Y(ix) = Form1.spec(Form1.modrank(ix + 1))
+                modes(ix) = PeptideArray.modextype(PeptideArray.modrank(ix + 1))
+                Y(ix) = PeptideArray.spec(PeptideArray.modrank(ix + 1))
             Next
         ElseIf SpecificityChartMode = SpecificityChartModeEnum.MULTIPEPBK Then
             SpecificityChart.Titles.Item(0).Text += " (All Matching to Background)"
             SpecificityChart.ChartAreas(0).AxisY.Title = "Average Intensity"
             For ix = 0 To 9
-                modes(ix) = Form1.modextype(Form1.modrankbk(ix + 1))
-                Y(ix) = Form1.spec2(Form1.modrankbk(ix + 1))
+                modes(ix) = PeptideArray.modextype(PeptideArray.modrankbk(ix + 1))
+                Y(ix) = PeptideArray.spec2(PeptideArray.modrankbk(ix + 1))
             Next
         Else
             SpecificityChart.Titles.Item(0).Text += " (Single Peptide Intensity)"
@@ -36,8 +36,8 @@ Partial Public Class resultsFrm
             ' In single-peptide mode the rank picks a peptide through Singles, and the bar shows
             ' that peptide's background-corrected intensity from intenback.
             For ix = 0 To 9
-                modes(ix) = Form1.modextype(Form1.modranksingle(ix + 1))
-                Y(ix) = Form1.intenback(Form1.Singles(Form1.modranksingle(ix + 1)))
+                modes(ix) = PeptideArray.modextype(PeptideArray.modranksingle(ix + 1))
+                Y(ix) = PeptideArray.intenback(PeptideArray.Singles(PeptideArray.modranksingle(ix + 1)))
             Next
         End If
 
@@ -66,7 +66,7 @@ Partial Public Class resultsFrm
     Private Sub UseNewBackground()
         ' The pending value from the background tab becomes the active one before everything is
         ' recalculated from it.
-        Form1.background = Form1.tempbackground
+        PeptideArray.background = PeptideArray.tempbackground
         RealUpdateFormData()
     End Sub
 
@@ -75,29 +75,29 @@ Partial Public Class resultsFrm
     End Sub
 
     Private Sub AutoBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoBtn.Click
-        Form1.tempbackground = Form1.AutomaticBackground()
+        PeptideArray.tempbackground = PeptideArray.AutomaticBackground()
         CreateBackgroundChart()
     End Sub
 
     Private Sub BackgroundChart_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BackgroundChart.Click
         ' The level is read off the y axis at the height clicked, kept within the axis' 0 to 1.
-        Form1.tempbackground = Math.Max(0, Math.Min(1, BackgroundChart.ChartAreas(0).AxisY.PixelPositionToValue(e.Y)))
+        PeptideArray.tempbackground = Math.Max(0, Math.Min(1, BackgroundChart.ChartAreas(0).AxisY.PixelPositionToValue(e.Y)))
         CreateBackgroundChart()
     End Sub
 
     Private Sub UpBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpBtn.Click
-        Form1.tempbackground = Math.Min(1, Form1.tempbackground + 0.01)
+        PeptideArray.tempbackground = Math.Min(1, PeptideArray.tempbackground + 0.01)
         CreateBackgroundChart()
     End Sub
 
     Private Sub DownBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownBtn.Click
-        Form1.tempbackground = Math.Max(0, Form1.tempbackground - 0.01)
+        PeptideArray.tempbackground = Math.Max(0, PeptideArray.tempbackground - 0.01)
         CreateBackgroundChart()
     End Sub
 
     Private Sub TextBackground_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBackground.Leave
         ' Text that is not a number leaves the level as it was; the redraw shows that level again.
-        If IsNumeric(TextBackground.Text) Then Form1.tempbackground = CDbl(TextBackground.Text)
+        If IsNumeric(TextBackground.Text) Then PeptideArray.tempbackground = CDbl(TextBackground.Text)
         CreateBackgroundChart()
     End Sub
 
@@ -487,7 +487,7 @@ Partial Public Class resultsFrm
         ' Tab 2 is the background tab. Leaving it while the edited background differs from the one
         ' in use asks whether to apply the new value.
         If e.TabPageIndex = 2 Then
-            If Form1.background <> Form1.tempbackground Then
+            If PeptideArray.background <> PeptideArray.tempbackground Then
                 DialogResult = MessageBox.Show("The background value has changed. Do you want to refresh all of the data using the new background value?", "MODified™ Histone Peptide Array Analysis", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
                 If DialogResult = MsgBoxResult.Yes Then
                     UseNewBackground()
@@ -512,27 +512,27 @@ Partial Public Class resultsFrm
         ' The top three modifications of the current mode are put into the three annotation boxes,
         ' in rank order.
         If SpecificityChartMode = SpecificityChartModeEnum.MULTIPEP Then
-            cbindex = FindInCB(mod1Box, Form1.modextype(Form1.modrank(1)))
+            cbindex = FindInCB(mod1Box, PeptideArray.modextype(PeptideArray.modrank(1)))
             ' IndexOf returns -1 when the text is not in the list, and the box then keeps its
             ' previous selection.
             If cbindex >= 0 Then mod1Box.SelectedIndex = cbindex
-            cbindex = FindInCB(mod2Box, Form1.modextype(Form1.modrank(2)))
+            cbindex = FindInCB(mod2Box, PeptideArray.modextype(PeptideArray.modrank(2)))
             If cbindex >= 0 Then mod2Box.SelectedIndex = cbindex
-            cbindex = FindInCB(mod3Box, Form1.modextype(Form1.modrank(3)))
+            cbindex = FindInCB(mod3Box, PeptideArray.modextype(PeptideArray.modrank(3)))
             If cbindex >= 0 Then mod3Box.SelectedIndex = cbindex
         ElseIf SpecificityChartMode = SpecificityChartModeEnum.MULTIPEPBK Then
-            cbindex = FindInCB(mod1Box, Form1.modextype(Form1.modrankbk(1)))
+            cbindex = FindInCB(mod1Box, PeptideArray.modextype(PeptideArray.modrankbk(1)))
             If cbindex >= 0 Then mod1Box.SelectedIndex = cbindex
-            cbindex = FindInCB(mod2Box, Form1.modextype(Form1.modrankbk(2)))
+            cbindex = FindInCB(mod2Box, PeptideArray.modextype(PeptideArray.modrankbk(2)))
             If cbindex >= 0 Then mod2Box.SelectedIndex = cbindex
-            cbindex = FindInCB(mod3Box, Form1.modextype(Form1.modrankbk(3)))
+            cbindex = FindInCB(mod3Box, PeptideArray.modextype(PeptideArray.modrankbk(3)))
             If cbindex >= 0 Then mod3Box.SelectedIndex = cbindex
         Else
-            cbindex = FindInCB(mod1Box, Form1.modextype(Form1.modranksingle(1)))
+            cbindex = FindInCB(mod1Box, PeptideArray.modextype(PeptideArray.modranksingle(1)))
             If cbindex >= 0 Then mod1Box.SelectedIndex = cbindex
-            cbindex = FindInCB(mod2Box, Form1.modextype(Form1.modranksingle(2)))
+            cbindex = FindInCB(mod2Box, PeptideArray.modextype(PeptideArray.modranksingle(2)))
             If cbindex >= 0 Then mod2Box.SelectedIndex = cbindex
-            cbindex = FindInCB(mod3Box, Form1.modextype(Form1.modranksingle(3)))
+            cbindex = FindInCB(mod3Box, PeptideArray.modextype(PeptideArray.modranksingle(3)))
             If cbindex >= 0 Then mod3Box.SelectedIndex = cbindex
         End If
 

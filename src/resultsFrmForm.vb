@@ -29,7 +29,7 @@ Partial Public Class resultsFrm
         Cursor.Current = Cursors.WaitCursor
 
         ' Rounded to 3 decimals, e.g. 0.12345 shows as 0.123.
-        Dim background As String = Format(Math.Round(Form1.background, 3), "")
+        Dim background As String = Format(Math.Round(PeptideArray.background, 3), "")
         ' This appends, so each rebuild adds another background line to the protocol.
         Protocol.Text += "Background: " & background & vbNewLine
 
@@ -53,8 +53,8 @@ Partial Public Class resultsFrm
     End Sub
     Private Sub AdjustForBackgroundIntensity()
         ' Intensity above the background in use, never below 0.
-        For n As Integer = 1 To Form1.peptot
-            Form1.intenback(n) = Math.Max(0, Form1.inten(n) - Form1.background)
+        For n As Integer = 1 To PeptideArray.peptot
+            PeptideArray.intenback(n) = Math.Max(0, PeptideArray.inten(n) - PeptideArray.background)
         Next
     End Sub
     Private Sub resultsFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -112,33 +112,33 @@ Partial Public Class resultsFrm
 
         ' Combo index and modextype index must refer to the same modification, so the box items
         ' must follow modextype order from 1.
-        ModificationAnalysisChart.ChartAreas(0).AxisX.Title = Form1.modextype(modnum)
+        ModificationAnalysisChart.ChartAreas(0).AxisX.Title = PeptideArray.modextype(modnum)
 
         Dim ValuePointCount As Integer = 0
         ' The first pass counts the matching peptides so the arrays can be sized exactly. A count
         ' of zero gives empty arrays and an empty chart.
-        For i As Double = 1 To Form1.peptot
-            If Form1.modif(i, modnum) <> 0 Then ValuePointCount += 1
+        For i As Double = 1 To PeptideArray.peptot
+            If PeptideArray.modif(i, modnum) <> 0 Then ValuePointCount += 1
         Next
         Dim yvalues(0 To ValuePointCount - 1) As Double
         Dim xlabels(0 To ValuePointCount - 1) As String
         Dim modpep As Integer = -1
         Dim pointslot As Integer = 0
-        For i As Double = 1 To Form1.peptot
-            If Form1.modif(i, modnum) <> 0 Then
+        For i As Double = 1 To PeptideArray.peptot
+            If PeptideArray.modif(i, modnum) <> 0 Then
                 xlabels(pointslot) = ""
                 ' Each label lists every modification on the peptide, comma-joined in modtot
                 ' order.
-                For j As Double = 1 To Form1.modtot
-                    If Form1.modif(i, j) <> 0 Then
+                For j As Double = 1 To PeptideArray.modtot
+                    If PeptideArray.modif(i, j) <> 0 Then
                         If xlabels(pointslot).Length > 0 Then xlabels(pointslot) &= ","
-                        xlabels(pointslot) &= Form1.modextype(j)
+                        xlabels(pointslot) &= PeptideArray.modextype(j)
                     End If
                 Next
                 ' modpep is the first peptide whose only modification is the selected one. Its bar
                 ' is starred below, e.g. "*" followed by that modification name.
-                If xlabels(pointslot) = Form1.modextype(modnum) AndAlso modpep < 0 Then modpep = pointslot
-                yvalues(pointslot) = Form1.intenback(i)
+                If xlabels(pointslot) = PeptideArray.modextype(modnum) AndAlso modpep < 0 Then modpep = pointslot
+                yvalues(pointslot) = PeptideArray.intenback(i)
                 pointslot += 1
             End If
         Next
@@ -146,7 +146,7 @@ Partial Public Class resultsFrm
         ModificationAnalysisChart.Series(0).Points.DataBindXY(xlabels, yvalues)
         For ic As Integer = 0 To ValuePointCount - 1
             If ic = modpep Then
-                ModificationAnalysisChart.Series(0).Points.Item(ic).AxisLabel = "*" & Form1.modextype(modnum)
+                ModificationAnalysisChart.Series(0).Points.Item(ic).AxisLabel = "*" & PeptideArray.modextype(modnum)
             End If
         Next
         ModificationAnalysisChart.Update()
@@ -175,27 +175,27 @@ Partial Public Class resultsFrm
         ReactivityChart.Series(0).CustomProperties = "PixelPointWidth = 8"
 
         ' This replaces the placeholder axis title set above whenever a modification is selected.
-        If modnum > 0 Then ReactivityChart.ChartAreas(0).AxisX.Title = Form1.modextype(modnum)
+        If modnum > 0 Then ReactivityChart.ChartAreas(0).AxisX.Title = PeptideArray.modextype(modnum)
 
-        Dim yvalues(0 To (Form1.modextot - 1)) As Double
-        Dim xlabels(0 To (Form1.modextot - 1)) As String
+        Dim yvalues(0 To (PeptideArray.modextot - 1)) As Double
+        Dim xlabels(0 To (PeptideArray.modextot - 1)) As String
 
         ' modadj stays 1 when the selected modification has no positive single-peptide index, or
         ' that peptide is not above background, so bars are unscaled. Example: a reference
         ' intensity of 0.4 gives Scaling 2.5, so 0.3 plots as 0.75 and 0.6 is capped at 1.0.
         Dim modadj As Double = 1.0
-        If Form1.Singles(modnum) > 0 AndAlso Form1.intenback(Form1.Singles(modnum)) > 0 Then
-            modadj = Form1.intenback(Form1.Singles(modnum))
+        If PeptideArray.Singles(modnum) > 0 AndAlso PeptideArray.intenback(PeptideArray.Singles(modnum)) > 0 Then
+            modadj = PeptideArray.intenback(PeptideArray.Singles(modnum))
         End If
         Dim Scaling As Double = 1.0 / modadj
-        For i As Double = 0 To Form1.modextot - 1
-            xlabels(i) = Form1.modextype(i + 1)
+        For i As Double = 0 To PeptideArray.modextot - 1
+            xlabels(i) = PeptideArray.modextype(i + 1)
             ' A negative Singles entry means no single-modification peptide exists, and that bar
             ' is plotted as 0.
-            If Form1.Singles(i + 1) < 0 Then
+            If PeptideArray.Singles(i + 1) < 0 Then
                 yvalues(i) = 0.0
             Else
-                yvalues(i) = Form1.intenback(Form1.Singles(i + 1))
+                yvalues(i) = PeptideArray.intenback(PeptideArray.Singles(i + 1))
             End If
             yvalues(i) *= Scaling
             ' The 1.0 cap also applies when no scaling is in effect.
@@ -205,21 +205,21 @@ Partial Public Class resultsFrm
 
         ' The last 13 bars are coloured by position from the end: 3 gold, 2 red, then 8 green.
         ' modextot must be at least 13, or these indices fall outside the points collection.
-        ReactivityChart.Series(0).Points(Form1.modextot - 13).Color = Color.Gold
-        ReactivityChart.Series(0).Points(Form1.modextot - 12).Color = Color.Gold
-        ReactivityChart.Series(0).Points(Form1.modextot - 11).Color = Color.Gold
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 13).Color = Color.Gold
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 12).Color = Color.Gold
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 11).Color = Color.Gold
 
-        ReactivityChart.Series(0).Points(Form1.modextot - 10).Color = Color.Red
-        ReactivityChart.Series(0).Points(Form1.modextot - 9).Color = Color.Red
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 10).Color = Color.Red
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 9).Color = Color.Red
 
-        ReactivityChart.Series(0).Points(Form1.modextot - 8).Color = Color.Green
-        ReactivityChart.Series(0).Points(Form1.modextot - 7).Color = Color.Green
-        ReactivityChart.Series(0).Points(Form1.modextot - 6).Color = Color.Green
-        ReactivityChart.Series(0).Points(Form1.modextot - 5).Color = Color.Green
-        ReactivityChart.Series(0).Points(Form1.modextot - 4).Color = Color.Green
-        ReactivityChart.Series(0).Points(Form1.modextot - 3).Color = Color.Green
-        ReactivityChart.Series(0).Points(Form1.modextot - 2).Color = Color.Green
-        ReactivityChart.Series(0).Points(Form1.modextot - 1).Color = Color.Green
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 8).Color = Color.Green
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 7).Color = Color.Green
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 6).Color = Color.Green
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 5).Color = Color.Green
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 4).Color = Color.Green
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 3).Color = Color.Green
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 2).Color = Color.Green
+        ReactivityChart.Series(0).Points(PeptideArray.modextot - 1).Color = Color.Green
 
         ReactivityChart.Update()
     End Sub
@@ -227,19 +227,19 @@ Partial Public Class resultsFrm
         AlignmentPictureBox.Image = SlideScan.spottedmaster_pic
     End Sub
     Private Sub CreateBackgroundChart()
-        Dim PeptideNumbers(0 To Form1.peptot - 1) As Double
-        Dim Intensities(0 To Form1.peptot - 1) As Double
-        For i As Integer = 0 To Form1.peptot - 1
+        Dim PeptideNumbers(0 To PeptideArray.peptot - 1) As Double
+        Dim Intensities(0 To PeptideArray.peptot - 1) As Double
+        For i As Integer = 0 To PeptideArray.peptot - 1
             PeptideNumbers(i) = i + 1
-            Intensities(i) = Form1.inten(i + 1)
+            Intensities(i) = PeptideArray.inten(i + 1)
         Next
         BackgroundChart.Titles.Item(1).Text = SlideScan.ChartSubtitlesBox.Text
         BackgroundChart.Titles.Item(2).Text = SlideScan.ExperimentNotesBox.Text
 
         BackgroundChart.Series("Data").Points.DataBindXY(PeptideNumbers, Intensities)
         ' The level being edited, as a line across all peptides.
-        BackgroundChart.Series("Background").Points.DataBindXY({1.0, Form1.peptot}, {Form1.tempbackground, Form1.tempbackground})
-        TextBackground.Text = Format(Math.Round(Form1.tempbackground, 3), "")
+        BackgroundChart.Series("Background").Points.DataBindXY({1.0, PeptideArray.peptot}, {PeptideArray.tempbackground, PeptideArray.tempbackground})
+        TextBackground.Text = Format(Math.Round(PeptideArray.tempbackground, 3), "")
         BackgroundChart.Update()
     End Sub
     ''' <summary>
@@ -247,7 +247,7 @@ Partial Public Class resultsFrm
     ''' no kind.
     ''' </summary>
     Private Function ColourPart(ByVal Box As ComboBox, ByVal n As Integer) As Integer
-        If Box.SelectedIndex > 0 AndAlso Form1.modif(n, Box.SelectedIndex) <> 0 Then Return 255
+        If Box.SelectedIndex > 0 AndAlso PeptideArray.modif(n, Box.SelectedIndex) <> 0 Then Return 255
         Return 0
     End Function
     Private Sub CreateAnnotatedImage()
@@ -257,7 +257,7 @@ Partial Public Class resultsFrm
         g.DrawImage(SlideScan.adjustedmaster_pic, 0, AnnotationPictureOffsetY)
 
         Dim radius As Single = SlideScan.radius
-        For n As Integer = 1 To Form1.peptot
+        For n As Integer = 1 To PeptideArray.peptot
             Dim LeftSpot As New RectangleF(SlideScan.SpotXL(n) - radius, SlideScan.SpotYL(n) - radius + AnnotationPictureOffsetY, radius * 2, radius * 2)
             Dim RightSpot As New RectangleF(SlideScan.SpotXR(n) - radius, SlideScan.SpotYR(n) - radius + AnnotationPictureOffsetY, radius * 2, radius * 2)
             ' mod1Box gives red, mod2Box green and mod3Box blue, added together where a peptide carries
@@ -281,13 +281,13 @@ Partial Public Class resultsFrm
         Dim ErrorChartCounts(0 To 6) As Integer
         Dim ErrorChartLabels(0 To 6) As String
 
-        Dim LeftInts(0 To Form1.peptot - 1) As Double
-        Dim RightInts(0 To Form1.peptot - 1) As Double
+        Dim LeftInts(0 To PeptideArray.peptot - 1) As Double
+        Dim RightInts(0 To PeptideArray.peptot - 1) As Double
 
         Dim FontTitleChart As New Font("Arial", 11, FontStyle.Bold)
         Dim FontCharacteristics As New Font("Arial", 10, FontStyle.Regular)
 
-        For i As Double = 0 To Form1.peptot - 1
+        For i As Double = 0 To PeptideArray.peptot - 1
             LeftInts(i) = SlideScan.SpotIntL(i + 1)
             RightInts(i) = SlideScan.SpotIntR(i + 1)
             ' A spot with both sides zero is plotted at 1e-10 on both axes. A spot with only one
@@ -309,7 +309,7 @@ Partial Public Class resultsFrm
         Next i
         ' Bin bounds exclude their upper edge, e.g. an error of 0.05 counts in "5-10%". Errors are
         ' fractions, while the labels show percent.
-        For i As Double = 1 To Form1.peptot
+        For i As Double = 1 To PeptideArray.peptot
             If SlideScan.spotinterror(i) < 0.05 Then
                 ErrorChartCounts(0) += 1
             ElseIf SlideScan.spotinterror(i) < 0.1 Then

@@ -182,6 +182,6 @@ Module Driver
     End Function
 
     Public Function Kind(ByVal Name As String) As Integer
-        Return Array.IndexOf(Form1.modextype, Name)
+        Return Array.IndexOf(PeptideArray.modextype, Name)
     End Function
 End Module

@@ -29,37 +29,37 @@ Public Class ResultsTests
                        Dim Results As resultsFrm = Analyse(NewFolder())
                        Results.TabControl.SelectedIndex = 2
                        Dim Line As Series = Results.BackgroundChart.Series("Background")
-                       Assert.Equal(Form1.inten(3), Results.BackgroundChart.Series("Data").Points(2).YValue)
+                       Assert.Equal(PeptideArray.inten(3), Results.BackgroundChart.Series("Data").Points(2).YValue)
 
                        Raise(Results.BackgroundChart, "OnClick", New MouseEventArgs(MouseButtons.Left, 1, 300, Results.BackgroundChart.Height \ 2, 0))
-                       Dim Clicked As Double = Form1.tempbackground
+                       Dim Clicked As Double = PeptideArray.tempbackground
                        Assert.InRange(Clicked, 0.05, 0.95)
                        Raise(Results.BackgroundChart, "OnClick", New MouseEventArgs(MouseButtons.Left, 1, 300, Results.BackgroundChart.Height \ 3, 0))
-                       Assert.True(Form1.tempbackground > Clicked, "a higher click sets a higher level")
+                       Assert.True(PeptideArray.tempbackground > Clicked, "a higher click sets a higher level")
                        Raise(Results.BackgroundChart, "OnClick", New MouseEventArgs(MouseButtons.Left, 1, 300, 2, 0))
-                       Assert.Equal(1.0, Form1.tempbackground)
+                       Assert.Equal(1.0, PeptideArray.tempbackground)
                        Assert.Equal(1.0, Line.Points(0).YValue)
 
                        Results.TextBackground.Text = "0.25"
                        Raise(Results.TextBackground, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-                       Assert.Equal(0.25, Form1.tempbackground)
+                       Assert.Equal(0.25, PeptideArray.tempbackground)
                        Assert.Equal(0.25, Line.Points(1).YValue)
                        Results.TextBackground.Text = "level"
                        Raise(Results.TextBackground, "OnLeave", EventArgs.Empty)
-                       Assert.Equal(0.25, Form1.tempbackground)
+                       Assert.Equal(0.25, PeptideArray.tempbackground)
                        Assert.Equal("0.25", Results.TextBackground.Text)
 
                        Results.AutoBtn.PerformClick()
-                       Assert.Equal(Form1.background, Form1.tempbackground)
+                       Assert.Equal(PeptideArray.background, PeptideArray.tempbackground)
 
-                       Form1.tempbackground = 0.995
+                       PeptideArray.tempbackground = 0.995
                        Raise(Results.UpBtn, "OnClick", EventArgs.Empty)
-                       Assert.Equal(1.0, Form1.tempbackground)
-                       Form1.tempbackground = 0.005
+                       Assert.Equal(1.0, PeptideArray.tempbackground)
+                       PeptideArray.tempbackground = 0.005
                        Raise(Results.DownBtn, "OnClick", EventArgs.Empty)
-                       Assert.Equal(0.0, Form1.tempbackground)
+                       Assert.Equal(0.0, PeptideArray.tempbackground)
                        Raise(Results.UpBtn, "OnClick", EventArgs.Empty)
-                       Assert.Equal(0.01, Form1.tempbackground, 9)
+                       Assert.Equal(0.01, PeptideArray.tempbackground, 9)
                        Assert.Equal("0.01", Results.TextBackground.Text)
                    End Sub)
     End Sub
@@ -69,22 +69,22 @@ Public Class ResultsTests
         OnUiThread(Sub()
                        Dim Results As resultsFrm = Analyse(NewFolder())
                        Results.TabControl.SelectedIndex = 2
-                       Form1.tempbackground = 0.5
+                       PeptideArray.tempbackground = 0.5
                        Results.UseNewBackgroundButton.PerformClick()
-                       Assert.Equal(0.5, Form1.background)
-                       Assert.Equal(0.5, Form1.intenback(3), 6)
-                       Assert.Equal(0.0, Form1.intenback(1))
+                       Assert.Equal(0.5, PeptideArray.background)
+                       Assert.Equal(0.5, PeptideArray.intenback(3), 6)
+                       Assert.Equal(0.0, PeptideArray.intenback(1))
                        Assert.Contains("Background: 0.5", Results.Protocol.Text)
 
-                       Form1.tempbackground = 0.6
+                       PeptideArray.tempbackground = 0.6
                        Answer(Press("Cancel"))
                        Results.TabControl.SelectedIndex = 3
                        Assert.Equal(2, Results.TabControl.SelectedIndex)
                        Answer(Press("Yes"))
                        Results.TabControl.SelectedIndex = 3
                        Assert.Equal(3, Results.TabControl.SelectedIndex)
-                       Assert.Equal(0.6, Form1.background)
-                       Assert.Equal(0.4, Form1.intenback(3), 6)
+                       Assert.Equal(0.6, PeptideArray.background)
+                       Assert.Equal(0.4, PeptideArray.intenback(3), 6)
                    End Sub)
     End Sub
 
@@ -97,25 +97,25 @@ Public Class ResultsTests
                        Results.MultiPeptideSpecificityButton.Checked = False
                        Results.MultiPeptideSpecificityButton.Checked = True
                        Assert.Equal("H3K4me3", Specificity.Points(0).XText)
-                       Assert.Equal(Form1.spec(Top), Specificity.Points(0).YValue)
+                       Assert.Equal(PeptideArray.spec(Top), Specificity.Points(0).YValue)
                        Results.SinglePeptideSpecificityButton.Checked = True
                        Assert.Contains("(Single Peptide Intensity)", Results.SpecificityChart.Titles(0).Text)
-                       Assert.Equal(Form1.intenback(3), Specificity.Points(0).YValue)
+                       Assert.Equal(PeptideArray.intenback(3), Specificity.Points(0).YValue)
 
                        ' Scaled by kind 4, whose single peptide (A4) is drawn at level 0.4.
                        Results.ModForReactivityBox.SelectedIndex = 4
                        Dim Reactivity As Series = Results.ReactivityChart.Series(0)
                        Assert.EndsWith("(Scaled)", Results.ReactivityChart.Titles(0).Text)
                        Assert.Equal(1.0, Reactivity.Points(3).YValue, 9)
-                       Assert.Equal(Math.Min(1, Form1.intenback(Form1.Singles(Top)) / Form1.intenback(4)), Reactivity.Points(Top - 1).YValue, 9)
-                       Assert.Equal(Color.Gold, Reactivity.Points(Form1.modextot - 13).Color)
-                       Assert.Equal(Color.Green, Reactivity.Points(Form1.modextot - 1).Color)
+                       Assert.Equal(Math.Min(1, PeptideArray.intenback(PeptideArray.Singles(Top)) / PeptideArray.intenback(4)), Reactivity.Points(Top - 1).YValue, 9)
+                       Assert.Equal(Color.Gold, Reactivity.Points(PeptideArray.modextot - 13).Color)
+                       Assert.Equal(Color.Green, Reactivity.Points(PeptideArray.modextot - 1).Color)
 
                        Results.ModForAnalysisBox.SelectedIndex = Top
                        Dim Carriers As Series = Results.ModificationAnalysisChart.Series(0)
                        Assert.Equal(Layout().Count(Function(Row) Row.Contains("H3K4me3")), Carriers.Points.Count)
                        Assert.Equal("*H3K4me3", Carriers.Points(0).AxisLabel)
-                       Assert.Equal(Form1.intenback(3), Carriers.Points(0).YValue)
+                       Assert.Equal(PeptideArray.intenback(3), Carriers.Points(0).YValue)
                    End Sub)
     End Sub
 
@@ -176,8 +176,8 @@ Public Class ResultsTests
                        Results.MultiPeptideSpecificityButton.Checked = True
                        Results.TabControl.SelectedIndex = 6
                        Results.ShowSpecButton.PerformClick()
-                       Assert.Equal(Form1.modextype(Form1.modrank(1)), Results.mod1Box.SelectedItem)
-                       Assert.Equal(Form1.modextype(Form1.modrank(3)), Results.mod3Box.SelectedItem)
+                       Assert.Equal(PeptideArray.modextype(PeptideArray.modrank(1)), Results.mod1Box.SelectedItem)
+                       Assert.Equal(PeptideArray.modextype(PeptideArray.modrank(3)), Results.mod3Box.SelectedItem)
                        Results.BothChckBox.Checked = False
                        Results.GridChckBox.Checked = False
                    End Sub)
@@ -192,10 +192,10 @@ Public Class ResultsTests
                        Assert.Contains("H3K4me3", Peptides(1))
                        Assert.StartsWith("1" & Forms.SlideScan.listsep, Peptides(1))
                        Dim Kinds() As String = Results.RankedModificationsTabTextBox.Lines.Where(Function(l) l <> "").ToArray()
-                       Assert.Equal(Form1.modextot + 1, Kinds.Length)
+                       Assert.Equal(PeptideArray.modextot + 1, Kinds.Length)
                        Assert.StartsWith("1" & Forms.SlideScan.listsep & "H3K4me3" & Forms.SlideScan.listsep, Kinds(1))
                        Assert.Contains("Slide image file loaded: " & Forms.SlideScan.imagename, Results.Protocol.Text)
-                       Assert.Contains("Background: " & Format(Math.Round(Form1.background, 3), ""), Results.Protocol.Text)
+                       Assert.Contains("Background: " & Format(Math.Round(PeptideArray.background, 3), ""), Results.Protocol.Text)
                    End Sub)
     End Sub
 

@@ -33,7 +33,7 @@ Public Class SlideScanTests
     Public Sub OpenSlideLoadsTheLayoutOnceAndFitsTheImage()
         OnUiThread(Sub()
                        Dim Slides As SlideScan = OpenSlide(MakeSlide(NewFolder()))
-                       Assert.Equal(384, Form1.peptot)
+                       Assert.Equal(384, PeptideArray.peptot)
                        Assert.Equal("slide", Slides.ChartSubtitlesBox.Text)
                        Assert.Contains(Format(Slides.imagetimestamp, "Medium Time"), Slides.ExperimentNotesBox.Text)
                        Assert.Equal("slide - " & Title, Slides.Text)
@@ -43,7 +43,7 @@ Public Class SlideScanTests
                        ' The menu's Open Slide, cancelled: the layout is not loaded again.
                        Answer(Press("Cancel"))
                        Slides.StartToolStripMenuItem.PerformClick()
-                       Assert.Equal(Form1.modextot + 1, Forms.resultsFrm.mod1Box.Items.Count)
+                       Assert.Equal(PeptideArray.modextot + 1, Forms.resultsFrm.mod1Box.Items.Count)
                        Assert.Equal("slide", Slides.ChartSubtitlesBox.Text)
                    End Sub)
     End Sub
@@ -57,8 +57,8 @@ Public Class SlideScanTests
                        AssignSpots(Slides)
                        Slides.btnExtractInt.PerformClick()
                        ' Peptide 3 carries H3K4me3 alone, the brightest spot of the inverted slide.
-                       Assert.Equal(1.0, Form1.inten(3), 6)
-                       Assert.True(Form1.inten(1) < 0.5)
+                       Assert.Equal(1.0, PeptideArray.inten(3), 6)
+                       Assert.True(PeptideArray.inten(1) < 0.5)
                        Slides.DarkRadioButton.Checked = True
                        Assert.Equal("False", GetSetting("Array Analysis", "Settings", "ImageIsInverted"))
                    End Sub)
@@ -139,10 +139,10 @@ Public Class SlideScanTests
                        Assert.False(Forms.SlideScan.Visible)
                        Assert.True(Results.Visible)
                        ' The darkest spots (H3K4me3) read 1 and the lightest (level 0.2) read 0.
-                       Assert.Equal(1.0, Form1.inten(3), 6)
-                       Assert.Equal(0.0, Form1.inten(5), 6)
-                       Assert.Equal(Form1.AutomaticBackground(), Form1.background)
-                       Assert.Equal(Form1.background, Form1.tempbackground)
+                       Assert.Equal(1.0, PeptideArray.inten(3), 6)
+                       Assert.Equal(0.0, PeptideArray.inten(5), 6)
+                       Assert.Equal(PeptideArray.AutomaticBackground(), PeptideArray.background)
+                       Assert.Equal(PeptideArray.background, PeptideArray.tempbackground)
                        Dim Rows() As String = Results.IntensitiesTextBox.Lines
                        Assert.Equal("Peptide Intensity Data", Rows(0))
                        Assert.StartsWith("3" & Forms.SlideScan.listsep & "A3" & Forms.SlideScan.listsep & "H3 1-20" & Forms.SlideScan.listsep & "H3K4me3", Rows(6))

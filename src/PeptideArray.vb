@@ -5,7 +5,7 @@ Imports System.IO
 ''' SlideScan and resultsFrm share. Peptides and modification kinds are numbered from 1; index 0 of
 ''' every array is unused.
 ''' </summary>
-Module Form1
+Module PeptideArray
     Public peptot As Integer 'number of peptides on one half of the slide
     Public namestuff(,) As String 'Location, Name, Mod 1 to Mod 4 of each peptide, empty where there is no mark
     Public modextot As Integer 'number of modification kinds
