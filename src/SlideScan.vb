@@ -134,25 +134,25 @@ Public Class SlideScan
             ' 340. An image at most 1000 x 340 is stretched to the full 1000 x 340.
             If HaveCropBox = False Then
                 'no restore the original with just a simple stretch
-                Dim candidatex As Single, candidatey As Single = 340, candidaty As Single = 1000.0
+                Dim HeightToWidth As Single, DrawHeight As Single = PicH, DrawWidth As Single = PicW
                 If master_pic.Width > PicW Then
                     'proportionally scale down to have at least the width-wise smaller will fit
-                    candidatex = master_pic.Height / master_pic.Width
-                    candidatey = candidatex * PicW
-                    candidaty = PicW
-                    If candidatey > PicH Then
-                        'oops - too long - take the candidatex as above
-                        'and the candidaty needs to be reduced to be able to fit 
-                        candidaty = candidaty * PicH / candidatey
-                        candidatey = PicH
+                    HeightToWidth = master_pic.Height / master_pic.Width
+                    DrawHeight = HeightToWidth * PicW
+                    DrawWidth = PicW
+                    If DrawHeight > PicH Then
+                        'oops - too long - take the HeightToWidth as above
+                        'and the DrawWidth needs to be reduced to be able to fit 
+                        DrawWidth = DrawWidth * PicH / DrawHeight
+                        DrawHeight = PicH
                     End If
                 ElseIf master_pic.Height > PicH Then
-                    'scale image proportionally so height matters - so candidatey is 340 and candidaty < 1000 to scale appropriately
-                    candidaty = (master_pic.Width * PicH) / master_pic.Height
-                    candidatey = PicH
+                    'scale image proportionally so height matters - so DrawHeight is 340 and DrawWidth < 1000 to scale appropriately
+                    DrawWidth = (master_pic.Width * PicH) / master_pic.Height
+                    DrawHeight = PicH
                 End If
 
-                g.DrawImage(master_pic, 0, 0, candidaty, candidatey)
+                g.DrawImage(master_pic, 0, 0, DrawWidth, DrawHeight)
             Else
                 ' Used only while HaveCropBox is True. The crop region is stretched over the whole
                 ' PicW x PicH area, which CropButton_Click's mapping assumes.
@@ -176,7 +176,6 @@ Public Class SlideScan
 
     Private Sub SpotSelection()
         Dim pt As Point = SlidePic.PointToClient(Windows.Forms.Cursor.Position)
-        Dim circlepen As New Pen(Color.Red, 1)
         txtbxResults.Text += "X=" & Str(pt.X) & ",Y= " & Str(pt.Y) & vbCrLf
         X = pt.X
         Y = pt.Y
@@ -217,13 +216,13 @@ Public Class SlideScan
     Private Sub EnableButtons()
         ' An Integer compared with Nothing compares with 0, so a click at x = 0 or y = 0 reads as
         ' no click.
-        Dim havesomehow As Boolean = (X <> Nothing) AndAlso (Y <> Nothing)
-        btnAssignLeft.Enabled = havesomehow
-        cbLY.Enabled = havesomehow
-        cbLX.Enabled = havesomehow
-        btnAssignRight.Enabled = havesomehow
-        cbRY.Enabled = havesomehow
-        cbRX.Enabled = havesomehow
+        Dim HaveClick As Boolean = (X <> Nothing) AndAlso (Y <> Nothing)
+        btnAssignLeft.Enabled = HaveClick
+        cbLY.Enabled = HaveClick
+        cbLX.Enabled = HaveClick
+        btnAssignRight.Enabled = HaveClick
+        cbRY.Enabled = HaveClick
+        cbRX.Enabled = HaveClick
 
         Dim havevectors = False
         If HaveA AndAlso HaveB Then
@@ -350,7 +349,7 @@ Public Class SlideScan
         EnableButtons()
     End Sub
 
-    Private Sub cbRX_SelectionChangeCommitted_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbRX.SelectionChangeCommitted
+    Private Sub cbRX_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbRX.SelectionChangeCommitted
         If Not HaveB Then
             AssignRight()
 
@@ -545,63 +544,62 @@ Public Class SlideScan
     End Sub
 
     Private Sub btnExtractInt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExtractInt.Click
-        Dim resfilerasterX As Integer
-        Dim ImageScan As Bitmap = New Bitmap(SlidePic.Image) 'Get scanned image'
-        Dim L_max, r_max As Double
+        Dim SpotNumber As Integer
+        Dim MaxIntensity, MinIntensity As Double
         Dim TempString As String = ""
 
         LogImageSpotAssignmentProtocol()
 
         'Extracts the Intensities from all the spots (left and right spot, each with a radius of 2)
-        For resfilerasterX = 1 To (16 * 24)
+        For SpotNumber = 1 To (16 * 24)
             ' The left and right arrays are indexed alike, so index n pairs the left and right
             ' copies of the same peptide.
-            SpotIntL(resfilerasterX) = AverageCircleIntensity(CInt(SpotXL(resfilerasterX)), CInt(SpotYL(resfilerasterX)), 2)
-            SpotIntR(resfilerasterX) = AverageCircleIntensity(CInt(SpotXR(resfilerasterX)), CInt(SpotYR(resfilerasterX)), 2)
+            SpotIntL(SpotNumber) = AverageCircleIntensity(CInt(SpotXL(SpotNumber)), CInt(SpotYL(SpotNumber)), 2)
+            SpotIntR(SpotNumber) = AverageCircleIntensity(CInt(SpotXR(SpotNumber)), CInt(SpotYR(SpotNumber)), 2)
         Next
 
-        ' Despite the names, L_max ends as the overall maximum and r_max as the overall minimum
-        ' over both sides. Both start from the same value so either array can move them.
-        L_max = SpotIntR(1)
-        r_max = SpotIntR(1)
-        For resfilerasterX = 1 To (16 * 24)
-            If (SpotIntR(resfilerasterX) > L_max) Then
-                L_max = SpotIntR(resfilerasterX)
+        ' The maximum and minimum over both sides. Both start from the same value so either array
+        ' can move them.
+        MaxIntensity = SpotIntR(1)
+        MinIntensity = SpotIntR(1)
+        For SpotNumber = 1 To (16 * 24)
+            If (SpotIntR(SpotNumber) > MaxIntensity) Then
+                MaxIntensity = SpotIntR(SpotNumber)
             End If
-            If (SpotIntL(resfilerasterX) > L_max) Then
-                L_max = SpotIntL(resfilerasterX)
+            If (SpotIntL(SpotNumber) > MaxIntensity) Then
+                MaxIntensity = SpotIntL(SpotNumber)
             End If
-            If (SpotIntR(resfilerasterX) < r_max) Then
-                r_max = SpotIntR(resfilerasterX)
+            If (SpotIntR(SpotNumber) < MinIntensity) Then
+                MinIntensity = SpotIntR(SpotNumber)
             End If
-            If (SpotIntL(resfilerasterX) < r_max) Then
-                r_max = SpotIntL(resfilerasterX)
+            If (SpotIntL(SpotNumber) < MinIntensity) Then
+                MinIntensity = SpotIntL(SpotNumber)
             End If
 
 
         Next
 
 
-        For resfilerasterX = 1 To (16 * 24)
+        For SpotNumber = 1 To (16 * 24)
             ' Min-max scaling to 0..1. With min 0.1 and max 0.6, a value of 0.35 becomes 0.5. If
             ' every spot is equal, all values become 0 instead of dividing by zero.
-            If ((L_max - r_max) = 0) Then
-                SpotIntR(resfilerasterX) = 0
-                SpotIntL(resfilerasterX) = 0
+            If ((MaxIntensity - MinIntensity) = 0) Then
+                SpotIntR(SpotNumber) = 0
+                SpotIntL(SpotNumber) = 0
             Else
-                SpotIntR(resfilerasterX) = (SpotIntR(resfilerasterX) - r_max) / (L_max - r_max)
-                SpotIntL(resfilerasterX) = (SpotIntL(resfilerasterX) - r_max) / (L_max - r_max)
+                SpotIntR(SpotNumber) = (SpotIntR(SpotNumber) - MinIntensity) / (MaxIntensity - MinIntensity)
+                SpotIntL(SpotNumber) = (SpotIntL(SpotNumber) - MinIntensity) / (MaxIntensity - MinIntensity)
             End If
-            SpotIntAvrg(resfilerasterX) = (SpotIntL(resfilerasterX) + SpotIntR(resfilerasterX)) / 2
-            PeptideArray.inten(resfilerasterX) = SpotIntAvrg(resfilerasterX)
+            SpotIntAvrg(SpotNumber) = (SpotIntL(SpotNumber) + SpotIntR(SpotNumber)) / 2
+            PeptideArray.inten(SpotNumber) = SpotIntAvrg(SpotNumber)
         Next
 
 
         PeptideArray.norm()
-        For resfilerasterX = 1 To (16 * 24)
+        For SpotNumber = 1 To (16 * 24)
             ' Error is half the left/right difference. With L 0.8 and R 0.4, the average is 0.6
             ' and the error 0.2.
-            spotinterror(resfilerasterX) = Math.Abs(SpotIntAvrg(resfilerasterX) - SpotIntL(resfilerasterX))
+            spotinterror(SpotNumber) = Math.Abs(SpotIntAvrg(SpotNumber) - SpotIntL(SpotNumber))
         Next
 
         'Replace the above printings in Intensities text with the Results txt box
@@ -613,9 +611,9 @@ Public Class SlideScan
         ' Columns are split by the current culture's list separator, while the numbers below come
         ' from Str$, which always uses a period and adds a leading space to non-negative values.
         TempString += "Peptide No." & listsep & "Location" & listsep & "Name" & listsep & "Mod 1" & listsep & "Mod 2" & listsep & "Mod 3" & listsep & "Mod 4" & listsep & "Intensity left" & listsep & "Intensity right" & listsep & "Intensity av." & listsep & "Error" & vbCrLf
-        For resfilerasterX = 1 To (16 * 24)
-            TempString += Format(resfilerasterX, "") & listsep & PeptideArray.namestuff(resfilerasterX, 1) & listsep & PeptideArray.namestuff(resfilerasterX, 2) & listsep & PeptideArray.namestuff(resfilerasterX, 3) & listsep & PeptideArray.namestuff(resfilerasterX, 4) & listsep & PeptideArray.namestuff(resfilerasterX, 5) & listsep & PeptideArray.namestuff(resfilerasterX, 6) & listsep
-            TempString += Str$(SpotIntL(resfilerasterX)) & listsep & Str$(SpotIntR(resfilerasterX)) & listsep & Str$(SpotIntAvrg(resfilerasterX)) & listsep & Str$(spotinterror(resfilerasterX)) & vbCrLf
+        For SpotNumber = 1 To (16 * 24)
+            TempString += Format(SpotNumber, "") & listsep & PeptideArray.namestuff(SpotNumber, 1) & listsep & PeptideArray.namestuff(SpotNumber, 2) & listsep & PeptideArray.namestuff(SpotNumber, 3) & listsep & PeptideArray.namestuff(SpotNumber, 4) & listsep & PeptideArray.namestuff(SpotNumber, 5) & listsep & PeptideArray.namestuff(SpotNumber, 6) & listsep
+            TempString += Str$(SpotIntL(SpotNumber)) & listsep & Str$(SpotIntR(SpotNumber)) & listsep & Str$(SpotIntAvrg(SpotNumber)) & listsep & Str$(spotinterror(SpotNumber)) & vbCrLf
         Next
 
         resultsFrm.IntensitiesTextBox.Text = TempString
@@ -700,17 +698,13 @@ Public Class SlideScan
         BY = 0
         X = 0
         Y = 0
-        LastY = 0
+        LastX = 0
         LastY = 0
         HaveA = False
         HaveB = False
         HaveLast = False
         AssignedSpots = False
         MouseCaptured = False
-        HaveA = False
-        HaveB = False
-        HaveLast = False
-        AssignedSpots = False
 
     End Sub
 
@@ -842,9 +836,6 @@ Public Class SlideScan
 
             g.DrawRectangle(Pens.Blue, r)
         End If
-        Dim xJustClicked As Integer = LastX, yJustClicked As Integer = LastY
-        Dim Axx As Integer = AX, Ayy As Integer = AY
-        Dim Bxx As Integer = BX, Byy As Integer = BY
         ' A wide white ring under the thin coloured one keeps the marker visible on dark slides.
         ' Red is the last click, green the left spot and blue the right spot.
         Dim eraserPen As New Pen(Color.White, 3)
@@ -852,16 +843,16 @@ Public Class SlideScan
         Dim bluecircle As New Pen(Color.Blue, 1)
         Dim greencircle As New Pen(Color.Green, 1)
         If HaveLast Then
-            g.DrawEllipse(redcircle, xJustClicked - 8, yJustClicked - 8, 16, 16)
+            g.DrawEllipse(redcircle, LastX - 8, LastY - 8, 16, 16)
         End If
 
         If HaveA Then
-            g.DrawEllipse(eraserPen, Axx - 8, Ayy - 8, 16, 16)
-            g.DrawEllipse(greencircle, Axx - 8, Ayy - 8, 16, 16)
+            g.DrawEllipse(eraserPen, AX - 8, AY - 8, 16, 16)
+            g.DrawEllipse(greencircle, AX - 8, AY - 8, 16, 16)
         End If
         If HaveB Then
-            g.DrawEllipse(eraserPen, Bxx - 8, Byy - 8, 16, 16)
-            g.DrawEllipse(bluecircle, Bxx - 8, Byy - 8, 16, 16)
+            g.DrawEllipse(eraserPen, BX - 8, BY - 8, 16, 16)
+            g.DrawEllipse(bluecircle, BX - 8, BY - 8, 16, 16)
         End If
 
         g.Dispose()
@@ -894,8 +885,6 @@ Public Class SlideScan
 
         End If
 
-        currentRatio = rectf.Height / rectf.Width
-
         Dim rect As Rectangle
         ' Maps display pixels back to master_pic pixels through the current crop. With a crop
         ' spanning 2000 px, X = 250 gives CropX1 + 0.25 * 2000 = CropX1 + 500.
@@ -907,9 +896,6 @@ Public Class SlideScan
         ' shrinks.
         If (rect.Top < 0) Then rect.Y = 0
         If (rect.Left < 0) Then rect.X = 0
-
-
-        currentRatio = rect.Height / rect.Width
 
         CropX1 = rect.Left
         CropY1 = rect.Top
