@@ -57,7 +57,7 @@ Partial Public Class resultsFrm
                 End If
             End If
         End If
-        AnnotationToolTip.Show(ArrayPlace, (arrayPict), e.X + 12, e.Y + 12)
+        AnnotationToolTip.Show(ArrayPlace, arrayPict, e.X + 12, e.Y + 12)
     End Sub
 
     Private Sub arrayPict_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles arrayPict.MouseLeave

@@ -107,7 +107,7 @@ Partial Public Class resultsFrm
 
     Private Sub resultsFrm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim DialogResult As System.Windows.Forms.DialogResult
-        Dim SaveAllFileName As Object
+        Dim SaveAllFileName As String
         If IsModified Then
             DialogResult = MessageBox.Show("Do you want to save the array analysis?", "MODified™ Histone Peptide Array Analysis", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning)
 
@@ -119,7 +119,7 @@ Partial Public Class resultsFrm
                     e.Cancel = True
                     Exit Sub
                 Else
-                    SaveAll(CStr(SaveAllFileName))
+                    SaveAll(SaveAllFileName)
                 End If
 
             ElseIf DialogResult = MsgBoxResult.Cancel Then
@@ -134,12 +134,12 @@ Partial Public Class resultsFrm
 
     End Sub
 
-    Private Function GetSaveAllFileName() As Object
+    Private Function GetSaveAllFileName() As String
         Dim TempFileName As String = GetSaveFileName(SlideScan.imagenm, "", "All Files (*.*)|*.*", "Save Analysis Files With Name...")
         If TempFileName Is Nothing Then
             Return Nothing
         Else
-            Using OverwriteMgs As New OverwriteFilesForm
+            Using OverwriteMsg As New OverwriteFilesForm
                 Dim NumFilesToWrite As Integer = 0
                 ' Only entries with a FileSuffix produce a file. Any existing file among them is
                 ' listed so the user can approve overwriting it.
@@ -148,14 +148,14 @@ Partial Public Class resultsFrm
                         Dim NextFileName As String = TempFileName & TabInfoItem.FileSuffix
                         If My.Computer.FileSystem.FileExists(NextFileName) Then
                             NumFilesToWrite += 1
-                            OverwriteMgs.FileListBox.Text &= NextFileName & vbCrLf
+                            OverwriteMsg.FileListBox.Text &= NextFileName & vbCrLf
                         End If
                     End If
                 Next
                 If NumFilesToWrite > 0 Then
                     ' Any answer other than OK aborts the whole Save All, and the caller treats
                     ' Nothing as cancelled.
-                    If OverwriteMgs.ShowDialog <> Windows.Forms.DialogResult.OK Then
+                    If OverwriteMsg.ShowDialog <> Windows.Forms.DialogResult.OK Then
                         Return Nothing
                     End If
                 End If
@@ -165,10 +165,9 @@ Partial Public Class resultsFrm
     End Function
 
     ''' <summary>
-    ''' Returns an Object so that Nothing can signal a cancelled dialog. Otherwise the value is the
-    ''' chosen path as a String.
+    ''' Returns the chosen path, or Nothing when the dialog is cancelled.
     ''' </summary>
-    Private Function GetSaveFileName(ByVal Name As String, ByVal Extension As String, ByVal Filter As String, ByVal Title As String) As Object
+    Private Function GetSaveFileName(ByVal Name As String, ByVal Extension As String, ByVal Filter As String, ByVal Title As String) As String
 
         Dim FileDialog As New SaveFileDialog
         FileDialog.Title = Title
@@ -195,7 +194,7 @@ Partial Public Class resultsFrm
         SaveScatterChart(PathAndBaseName, True)
         SaveErrorChart(PathAndBaseName, True)
         SaveBackgroundLevelChart(PathAndBaseName, True)
-        SaveSpecifictyChart(PathAndBaseName, True)
+        SaveSpecificityChart(PathAndBaseName, True)
         SaveAnnotationPic(PathAndBaseName, True)
         SaveReactivityChart(PathAndBaseName, True)
         SaveModAnalysisChart(PathAndBaseName, True)
@@ -226,7 +225,7 @@ Partial Public Class resultsFrm
             Case 6
                 SaveBackgroundLevelChart(PathAndBaseName, False)
             Case 9
-                SaveSpecifictyChart(PathAndBaseName, False)
+                SaveSpecificityChart(PathAndBaseName, False)
             Case 12
                 SaveReactivityChart(PathAndBaseName, False)
             Case 15
@@ -309,11 +308,9 @@ Partial Public Class resultsFrm
 
     Private Sub WriteTextFile(ByRef TheRichTextBox As RichTextBox, ByVal FileName As String)
         Cursor.Current = Cursors.WaitCursor
-        Dim TheText As String
         Try
-            TheText = TheRichTextBox.Text ' store text in a variable
             ' The False argument replaces any existing file rather than appending to it.
-            My.Computer.FileSystem.WriteAllText(FileName, TheText, False)
+            My.Computer.FileSystem.WriteAllText(FileName, TheRichTextBox.Text, False)
         Catch ex As Exception
             ShowFileWriteError(FileName)
             Exit Sub
@@ -352,7 +349,7 @@ Partial Public Class resultsFrm
         WriteChartFile(BackgroundChart, PathAndBaseName)
     End Sub
 
-    Public Sub SaveSpecifictyChart(ByVal PathAndBaseName As String, ByVal AddSuffix As Boolean)
+    Public Sub SaveSpecificityChart(ByVal PathAndBaseName As String, ByVal AddSuffix As Boolean)
         If AddSuffix Then
             PathAndBaseName &= TabsInfo(9).FileSuffix
         End If
@@ -409,12 +406,12 @@ Partial Public Class resultsFrm
 #Region "Menu Handlers"
 
     Private Sub SaveAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAllToolStripMenuItem.Click
-        Dim SaveFileName As Object
+        Dim SaveFileName As String
         SaveFileName = GetSaveAllFileName()
         If SaveFileName Is Nothing Then
             Exit Sub
         Else
-            SaveAll(CStr(SaveFileName))
+            SaveAll(SaveFileName)
         End If
     End Sub
 
@@ -482,7 +479,7 @@ Partial Public Class resultsFrm
         End If
     End Sub
 
-    Private Sub TheTabControl_Deselected(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs) Handles TabControl.Deselecting
+    Private Sub TabControl_Deselecting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs) Handles TabControl.Deselecting
         Dim DialogResult As System.Windows.Forms.DialogResult
         ' Tab 2 is the background tab. Leaving it while the edited background differs from the one
         ' in use asks whether to apply the new value.
@@ -502,7 +499,7 @@ Partial Public Class resultsFrm
     End Sub
 #End Region
 
-    Private Function FindInCB(ByVal obj As ComboBox, ByVal TextToFind As String) As Object
+    Private Function FindInCB(ByVal obj As ComboBox, ByVal TextToFind As String) As Integer
         Return obj.Items.IndexOf(TextToFind)
 
     End Function

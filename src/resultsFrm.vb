@@ -1,8 +1,5 @@
-Imports ARAN_Files.FileManipulationFunctions
-Imports ARAN_Files.CommonFunctions
 Imports System.Windows.Forms.DataVisualization
 Imports System.Windows.Forms.DataVisualization.Charting
-Imports ARAN_Files.ModificationTabInfo
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class resultsFrm

@@ -88,8 +88,6 @@ Partial Public Class resultsFrm
         Dim FontTitleChart As New Font("Arial", 11, FontStyle.Bold)
         Dim FontCharacteristics As New Font("Arial", 9, FontStyle.Regular)
 
-        Dim FontAnnotation As New Font("Arial", 9, FontStyle.Bold)
-
         ModificationAnalysisChart.Titles.Item(1).Text = SlideScan.ChartSubtitlesBox.Text
         ModificationAnalysisChart.Titles.Item(2).Text = SlideScan.ExperimentNotesBox.Text
 
@@ -117,19 +115,19 @@ Partial Public Class resultsFrm
         Dim ValuePointCount As Integer = 0
         ' The first pass counts the matching peptides so the arrays can be sized exactly. A count
         ' of zero gives empty arrays and an empty chart.
-        For i As Double = 1 To PeptideArray.peptot
+        For i As Integer = 1 To PeptideArray.peptot
             If PeptideArray.modif(i, modnum) <> 0 Then ValuePointCount += 1
         Next
         Dim yvalues(0 To ValuePointCount - 1) As Double
         Dim xlabels(0 To ValuePointCount - 1) As String
         Dim modpep As Integer = -1
         Dim pointslot As Integer = 0
-        For i As Double = 1 To PeptideArray.peptot
+        For i As Integer = 1 To PeptideArray.peptot
             If PeptideArray.modif(i, modnum) <> 0 Then
                 xlabels(pointslot) = ""
                 ' Each label lists every modification on the peptide, comma-joined in modtot
                 ' order.
-                For j As Double = 1 To PeptideArray.modtot
+                For j As Integer = 1 To PeptideArray.modtot
                     If PeptideArray.modif(i, j) <> 0 Then
                         If xlabels(pointslot).Length > 0 Then xlabels(pointslot) &= ","
                         xlabels(pointslot) &= PeptideArray.modextype(j)
@@ -153,9 +151,7 @@ Partial Public Class resultsFrm
     End Sub
     Private Sub CreateReactivityChart()
         Dim FontTitleChart As New Font("Arial", 11, FontStyle.Bold)
-        Dim FontCharacteristics As New Font("Arial", 9, FontStyle.Regular)
         Dim FontAxisLabels As New Font("Arial", 8, FontStyle.Regular)
-        Dim FontAnnotation As New Font("Arial", 9, FontStyle.Bold)
 
         ReactivityChart.Titles.Item(1).Text = SlideScan.ChartSubtitlesBox.Text
         ReactivityChart.Titles.Item(2).Text = SlideScan.ExperimentNotesBox.Text
@@ -188,7 +184,7 @@ Partial Public Class resultsFrm
             modadj = PeptideArray.intenback(PeptideArray.Singles(modnum))
         End If
         Dim Scaling As Double = 1.0 / modadj
-        For i As Double = 0 To PeptideArray.modextot - 1
+        For i As Integer = 0 To PeptideArray.modextot - 1
             xlabels(i) = PeptideArray.modextype(i + 1)
             ' A negative Singles entry means no single-modification peptide exists, and that bar
             ' is plotted as 0.
@@ -287,7 +283,7 @@ Partial Public Class resultsFrm
         Dim FontTitleChart As New Font("Arial", 11, FontStyle.Bold)
         Dim FontCharacteristics As New Font("Arial", 10, FontStyle.Regular)
 
-        For i As Double = 0 To PeptideArray.peptot - 1
+        For i As Integer = 0 To PeptideArray.peptot - 1
             LeftInts(i) = SlideScan.SpotIntL(i + 1)
             RightInts(i) = SlideScan.SpotIntR(i + 1)
             ' A spot with both sides zero is plotted at 1e-10 on both axes. A spot with only one
@@ -309,7 +305,7 @@ Partial Public Class resultsFrm
         Next i
         ' Bin bounds exclude their upper edge, e.g. an error of 0.05 counts in "5-10%". Errors are
         ' fractions, while the labels show percent.
-        For i As Double = 1 To PeptideArray.peptot
+        For i As Integer = 1 To PeptideArray.peptot
             If SlideScan.spotinterror(i) < 0.05 Then
                 ErrorChartCounts(0) += 1
             ElseIf SlideScan.spotinterror(i) < 0.1 Then
