@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms.DataVisualization.Charting
 Imports ARAN_Files
 
-''' <summary>The results window's jobs, each after the analysis of a made-up slide.</summary>
+''' <summary>What the results window does, each after the analysis of a made-up slide.</summary>
 Public Class ResultsTests
 
     Private Shared Function YValues(ByVal TheSeries As Series) As Double()

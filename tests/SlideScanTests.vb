@@ -1,7 +1,7 @@
 Imports System.IO
 Imports ARAN_Files
 
-''' <summary>The slide window's jobs, from the program's start to the analysis.</summary>
+''' <summary>What the slide window does, from the program's start to the analysis.</summary>
 Public Class SlideScanTests
 
     <Fact>
